@@ -293,15 +293,15 @@ Imports System.Security.Permissions
     End Property
     Public Property Connection_() As Boolean
         Get
-            Return RtuServer_1.Connection_
+            Return RtuServer_1.Connect_
         End Get
         Set(ByVal value As Boolean)
-            RtuServer_1.Connection_ = value
+            RtuServer_1.Connect_ = value
         End Set
     End Property
     Public Property Value_(ByVal TagId As Integer) As String
         Get
-            If TagId > 0 Then
+            If TagId >= 0 Then
                 Return RtuServer_1.Value_(TagId)
             Else
                 Return 0

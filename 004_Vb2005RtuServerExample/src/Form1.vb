@@ -50,7 +50,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
-        TextBox1.Text = RtuServer_1.Connection_
+        TextBox1.Text = RtuServer_1.Connect_
     End Sub
 
     Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click
