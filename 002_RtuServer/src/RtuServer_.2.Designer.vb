@@ -4,6 +4,7 @@ Partial Class RtuServer_
     Public Sub New()
         MyBase.New()
         InitializeComponent()
+        Acılıs()
     End Sub
 
     'UserControl overrides dispose to clean up the component list.
