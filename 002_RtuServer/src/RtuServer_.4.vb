@@ -235,6 +235,9 @@ Partial Public Class RtuServer_
                 DataGridView2.Rows(Jj).Cells(7).ErrorText = DataGridView1.Rows(Jj).Cells(4).ErrorText
             Next
             TreeView1.ExpandAll()
+            ' The groups of the loaded project, and the connect that AutoStart_ asks for.
+            GrupListesiYap()
+            If AutoStart Then ReStart.Start()
 
 
 

@@ -225,7 +225,7 @@ HataVar:
         TcpNext = True
     End Sub
 
-    Private Sub PokeTcp_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PokeTcp_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PokeTcp.Tick
         On Error Resume Next
         '**********Gonderme ilk sıra kontrol ediliyor-------------------**********************
         If Not TcpNext Then Exit Sub
