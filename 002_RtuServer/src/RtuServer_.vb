@@ -395,7 +395,8 @@ Sorgu:
             ' QueryWait 0 waits for a read reply and 2 for a write reply. Any other value sends
             ' the next request.
             If QueryWait = 0 Then
-                str = SerialPort1.ReadExisting
+                ' Mono's ReadExisting waits for data when none has come, so it is read only when some has.
+                If SerialPort1.BytesToRead > 0 Then str = SerialPort1.ReadExisting Else str = ""
                 For i = 1 To str.Length
                     ' Stop at the end of Byt_ or at 255, since BytCnt_ is a Byte.
                     If BytCnt_ >= Byt_.Length OrElse BytCnt_ = Byte.MaxValue Then Exit For
@@ -454,7 +455,7 @@ Sorgu:
                 End If
             Else
                 If QueryWait = 2 Then
-                    str = SerialPort1.ReadExisting
+                    If SerialPort1.BytesToRead > 0 Then str = SerialPort1.ReadExisting Else str = ""
                     For i = 1 To str.Length
                         If BytCnt_ >= Byt_.Length OrElse BytCnt_ = Byte.MaxValue Then Exit For
                         Byt_(BytCnt_) = Asc(Mid(str, i, 1))
