@@ -1,0 +1,56 @@
+Imports Xunit
+
+''' <summary>
+''' A Modbus TCP network: PokeTcp hands each request to TcpRead, which talks to the stand-in on
+''' 127.0.0.1.
+''' </summary>
+<Collection("StandIn")>
+Public Class TcpPollTests
+    Const Dead As String = "127.0.0.1:15999"
+    Const Live As String = "127.0.0.1:15020"
+
+    Private Function Tcp(ByVal Server As String, ByVal Values As Dictionary(Of UInteger, String), Optional ByVal Setup As Action(Of RtuServer.RtuServer_) = Nothing) As RtuServer.RtuServer_
+        Dim c As New RtuServer.RtuServer_
+        c.CreateControl()
+        If Setup IsNot Nothing Then Setup(c)
+        AddHandler c.ReadValue_, Sub(s, id, v) Values(id) = v
+        c.LoadSettings_ = StandIn.Project("Mod.TcpIp'" & Server.Replace(":", ",") & ",20,200", {RtuPollTests.Station1},
+                                          {"Station 1|G1|Cycle 1|30002|U16|Usigned int16", "Station 1|G1|Cycle 1|40301|H|Usigned int32"})
+        c.Connect_ = True
+        Return c
+    End Function
+
+    <Fact>
+    Public Sub ReadsAndWritesOverTcp()
+        Dim v As New Dictionary(Of UInteger, String)
+        Using c = Tcp(Live, v)
+            Assert.True(StandIn.Until(Function() v.Count = 2))
+            Assert.Equal("1123", v(0))
+            c.Value_(1) = "70000"
+            Assert.True(StandIn.Until(Function() v(1) = "70000"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NoServerTimesOutAndMarksTheStation()
+        Dim TimedOut As String = Nothing
+        Using c = Tcp(Dead, New Dictionary(Of UInteger, String))
+            AddHandler c.TimeOut_, Sub(s, n) TimedOut = n
+            Assert.True(StandIn.Until(Function() c.PlcErrorList_()(0) = "Station 1"))
+            Assert.Equal("Station 1", TimedOut)
+            Assert.True(Val(c.BadCount.Text) >= 2)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MovesToTheBackupServerAfterFailures()
+        Dim v As New Dictionary(Of UInteger, String)
+        Using c = Tcp(Dead, v, Sub(x)
+                                   x.ServerIpArray = {Dead}
+                                   x.ServerIp2Array = {Live}
+                               End Sub)
+            Assert.True(StandIn.Until(Function() v.Count = 2))
+            Assert.Equal("1123", v(0))
+        End Using
+    End Sub
+End Class
