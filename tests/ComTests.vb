@@ -45,3 +45,26 @@ Public Class ComTests
         End Using
     End Sub
 End Class
+
+<Collection("StandIn")>
+Public Class ComHostTests
+    <Fact>
+    Public Sub HostLoadsConnectsAndReadsThroughTheWrapper()
+        Dim Rtu As RTUSrv_COM = CreateObject("RTUServer_COM.RTUSrv_COM")
+        Dim v As New Dictionary(Of Integer, String)
+        AddHandler Rtu.ReadValuecom, Sub(s, id, x)
+                                         Assert.Same(Rtu, s)
+                                         v(id) = x
+                                     End Sub
+        Using Rtu
+            Rtu.CreateControl()
+            Rtu.LoadSettings_ = StandIn.Project("Mod.Rtu'" & StandIn.Port & ",9600,None,1,None,20,300", {RtuPollTests.Station1},
+                                                {"Station 1|G1|Cycle 1|40401|H|Usigned int16", "Station 1|G1|Cycle 1|30002|I|Usigned int16"})
+            Rtu.Connect_ = True
+            Assert.True(StandIn.Until(Function() v.Count = 2))
+            Assert.Equal("1123", v(1))
+            Rtu.Value_(0) = "77"
+            Assert.True(StandIn.Until(Function() Rtu.Value_(0) = "77"))
+        End Using
+    End Sub
+End Class

@@ -88,6 +88,17 @@ Public Class RtuPollTests
     End Sub
 
     <Fact>
+    Public Sub AutoStartConnectsALoadedProject()
+        Using c As New RtuServer.RtuServer_
+            c.CreateControl()
+            c.AutoStart_ = True
+            c.LoadSettings_ = StandIn.Project("Mod.Rtu'" & StandIn.Port & ",9600,None,1,None,20,300", {Station1}, {"Station 1|G1|Cycle 1|40001|H|Usigned int16"})
+            Assert.False(c.Connect_)
+            Assert.True(StandIn.Until(Function() c.Connect_, 5))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DisconnectRaisesConnectedFalse()
         Dim Status As Boolean = True
         Using c = Rtu({"Station 1|G1|Cycle 1|40001|H|Usigned int16"})
