@@ -79,11 +79,13 @@ Public Class RtuPollTests
 
     <Fact>
     Public Sub GroupWithCycle3IsReadAThirdAsOften()
-        Dim Count(1) As Integer
-        Using c = Rtu({"Station 1|Fast|Cycle 1|30001|A|Usigned int16", "Station 1|Slow|Cycle 3|30001|B|Usigned int16"})
+        Dim Count(2) As Integer
+        Using c = Rtu({"Station 1|Fast|Cycle 1|30001|A|Usigned int16", "Station 1|Slow|Cycle 3|30001|B|Usigned int16", "Station 1|Off|Cycle 1|30001|C|Usigned int16"})
+            c.GroupEnable_("Off") = False
             AddHandler c.ReadValue_, Sub(s, id, x) Count(id) += 1
             Assert.True(StandIn.Until(Function() Count(0) >= 30))
             Assert.InRange(Count(1), 9, 11)
+            Assert.Equal(0, Count(2))
         End Using
     End Sub
 
@@ -95,6 +97,20 @@ Public Class RtuPollTests
             c.LoadSettings_ = StandIn.Project("Mod.Rtu'" & StandIn.Port & ",9600,None,1,None,20,300", {Station1}, {"Station 1|G1|Cycle 1|40001|H|Usigned int16"})
             Assert.False(c.Connect_)
             Assert.True(StandIn.Until(Function() c.Connect_, 5))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PortThatDoesNotOpenLeavesTheControlOffline()
+        Dim Message As String = Nothing
+        Using c As New RtuServer.RtuServer_
+            c.CreateControl()
+            AddHandler c.GenericErr_, Sub(s, m) Message = m
+            c.LoadSettings_ = StandIn.Project("Mod.Rtu'/tmp/no-such-port,9600,None,1,None,20,300", {Station1}, {"Station 1|G1|Cycle 1|40001|H|Usigned int16"})
+            c.Connect_ = True
+            Assert.False(c.Connect_)
+            Assert.NotNull(Message)
+            Assert.Equal("Station 1", c.PlcErrorList_()(0))
         End Using
     End Sub
 
