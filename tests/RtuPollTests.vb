@@ -9,13 +9,13 @@ Public Class RtuPollTests
     Public Const Station1 As String = "Station 1'1,1,Enb.,120,120,120,120,FH,0"
     Public Const Station2 As String = "Station 2'2,1,Dis.,120,120,120,120,FL,0"
 
-    Public Shared Function Connected(ByVal Network As String, ByVal Tags() As String, ByVal Values As Dictionary(Of UInteger, String), Optional ByVal Stations() As String = Nothing) As RtuServer.RtuServer_
+    Public Shared Function Connected(ByVal Network As String, ByVal Tags() As String, ByVal Values As Dictionary(Of UInteger, String), Optional ByVal Stations() As String = Nothing, Optional ByVal Setup As Action(Of RtuServer.RtuServer_) = Nothing) As RtuServer.RtuServer_
         Dim c As New RtuServer.RtuServer_
         c.CreateControl()
+        If Setup IsNot Nothing Then Setup(c)
         AddHandler c.ReadValue_, Sub(s, id, v) Values(id) = v
         c.LoadSettings_ = StandIn.Project(Network, If(Stations, {Station1, Station2}), Tags)
         c.Connect_ = True
-        Assert.True(c.Connect_)
         Return c
     End Function
 

@@ -10,14 +10,8 @@ Public Class TcpPollTests
     Const Live As String = "127.0.0.1:15020"
 
     Private Function Tcp(ByVal Server As String, ByVal Values As Dictionary(Of UInteger, String), Optional ByVal Setup As Action(Of RtuServer.RtuServer_) = Nothing) As RtuServer.RtuServer_
-        Dim c As New RtuServer.RtuServer_
-        c.CreateControl()
-        If Setup IsNot Nothing Then Setup(c)
-        AddHandler c.ReadValue_, Sub(s, id, v) Values(id) = v
-        c.LoadSettings_ = StandIn.Project("Mod.TcpIp'" & Server.Replace(":", ",") & ",20,200", {RtuPollTests.Station1},
-                                          {"Station 1|G1|Cycle 1|30002|U16|Usigned int16", "Station 1|G1|Cycle 1|40301|H|Usigned int32"})
-        c.Connect_ = True
-        Return c
+        Return RtuPollTests.Connected("Mod.TcpIp'" & Server.Replace(":", ",") & ",20,200", {"Station 1|G1|Cycle 1|30002|U16|Usigned int16", "Station 1|G1|Cycle 1|40301|H|Usigned int32"},
+                                      Values, {RtuPollTests.Station1}, Setup)
     End Function
 
     <Fact>
