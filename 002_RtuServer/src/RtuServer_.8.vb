@@ -330,39 +330,23 @@ Partial Public Class RtuServer_
     End Function
 
     ''' <summary>
-    ''' A read that failed, TimedOut when no reply came at all. The same request goes out again until
-    ''' the station's retry count is used up; then the station is marked and the next block follows.
-    ''' PokeTcp_Tick counts the bad query itself.
+    ''' A read that failed, TimedOut when no reply came at all: the same request again, or the next
+    ''' block once the station's retries are used up.
     ''' </summary>
     Private Sub Hata(ByVal TimedOut As Boolean)
         On Error Resume Next
-        If Not ModbusMode Then BadCount.Text = Val(BadCount.Text) + 1
-        BytCnt_ = 0 : BytCntOnc_ = 0 : QueryWait = 1
-        If Not ModbusMode Then SerialPort1.DiscardInBuffer()
-        If FailRepeat < Val(Split(Split(DataGridView2.Rows(RowNo_).Cells(0).Value, "'")(1), ",")(1)) Then
-            FailRepeat += 1
-            Exit Sub
-        End If
-        FailRepeat = 0
-        IstasyonHata(DataGridView2.Rows(RowNo_).Cells(0).Value)
+        If Tekrar(DataGridView2.Rows(RowNo_).Cells(0).Value) Then Exit Sub
         SonrakiBlok()
     End Sub
 
     ''' <summary>
-    ''' A write that failed: sent again until the station's retry count is used up, then given up
-    ''' with SetErr_ and the next slot taken.
+    ''' A write that failed: sent again until the station's retries are used up, then given up with
+    ''' SetErr_ and the next slot taken.
     ''' </summary>
     Private Sub SendHata(ByVal TimedOut As Boolean)
         On Error Resume Next
         Dim Row As Integer = YazRowNo(YazSıra)
-        If Not ModbusMode Then BadCount.Text = Val(BadCount.Text) + 1
-        BytCnt_ = 0 : BytCntOnc_ = 0 : QueryWait = 1
-        If FailRepeat < Val(Split(Split(DataGridView2.Rows(Row).Cells(0).Value, "'")(1), ",")(1)) Then
-            FailRepeat += 1
-            Exit Sub
-        End If
-        FailRepeat = 0
-        IstasyonHata(DataGridView2.Rows(Row).Cells(0).Value)
+        If Tekrar(DataGridView2.Rows(Row).Cells(0).Value) Then Exit Sub
         ReadValueBlok(Row) = False
         YazVar(YazSıra) = False
         YazRowNo(YazSıra) = -1
@@ -370,14 +354,30 @@ Partial Public Class RtuServer_
         RaiseEvent SetErr_(Me, CUInt(Row))
     End Sub
 
-    Private Sub IstasyonHata(ByVal Station As String)
+    ''' <summary>
+    ''' A failed request to the station of this text: counted as bad (PokeTcp_Tick counts its own),
+    ''' and True while the station's retries last, so that the same request goes out again. After
+    ''' that the station is marked in ConFaultArr and its node.
+    ''' </summary>
+    Private Function Tekrar(ByVal Station As String) As Boolean
         On Error Resume Next
+        If Not ModbusMode Then
+            BadCount.Text = Val(BadCount.Text) + 1
+            SerialPort1.DiscardInBuffer()
+        End If
+        BytCnt_ = 0 : BytCntOnc_ = 0 : QueryWait = 1
+        If FailRepeat < FailRepeatedQueries_(Split(Station, "'")(0)) Then
+            FailRepeat += 1
+            Return True
+        End If
+        FailRepeat = 0
         ConFault = True
         ConFaultArr(ConFaultArrName.IndexOf(Station)) = True
         For Each Node As TreeNode In TreeView1.Nodes(0).Nodes
             If Node.Text = Station Then Node.BackColor = Color.Salmon
         Next
-    End Sub
+        Return False
+    End Function
 
     ''' <summary>
     ''' RTU only: a request with no reply at all after TimeOutTime. PollSyc_ counts the milliseconds
