@@ -12,9 +12,9 @@ Public Class RtuPollTests
     Public Shared Function Connected(ByVal Network As String, ByVal Tags() As String, ByVal Values As Dictionary(Of UInteger, String), Optional ByVal Stations() As String = Nothing, Optional ByVal Setup As Action(Of RtuServer.RtuServer_) = Nothing) As RtuServer.RtuServer_
         Dim c As New RtuServer.RtuServer_
         c.CreateControl()
-        If Setup IsNot Nothing Then Setup(c)
         AddHandler c.ReadValue_, Sub(s, id, v) Values(id) = v
         c.LoadSettings_ = StandIn.Project(Network, If(Stations, {Station1, Station2}), Tags)
+        If Setup IsNot Nothing Then Setup(c)
         c.Connect_ = True
         Return c
     End Function
@@ -86,6 +86,38 @@ Public Class RtuPollTests
             Assert.True(StandIn.Until(Function() Count(0) >= 30))
             Assert.InRange(Count(1), 9, 11)
             Assert.Equal(0, Count(2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WriteToAnInputRegisterIsGivenUp()
+        Dim SetErr As New List(Of UInteger)
+        Using c = Rtu({"Station 1|G1|Cycle 1|30701|I|Usigned int16", "Station 1|G1|Cycle 1|40702|H|Usigned int16"})
+            AddHandler c.SetErr_, Sub(s, id) SetErr.Add(id)
+            c.Value_(0) = "5"
+            c.Value_(1) = "6"
+            Assert.True(StandIn.Until(Function() StandIn.Holding(701) = 6))
+            Assert.Equal({0UI}, SetErr)
+            Assert.Equal(0, StandIn.Holding(700))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EveryGroupSwitchedOffReadsNothingAndStillWrites()
+        Dim v As New Dictionary(Of UInteger, String), Reads As Integer
+        Using c = Rtu({"Station 1|G1|Cycle 1|30002|I|Usigned int16", "Station 1|G2|Cycle 1|40711|H|Usigned int16"}, v)
+            Assert.True(StandIn.Until(Function() v.Count = 2))
+            c.GroupEnable_("G1") = False
+            c.GroupEnable_("G2") = False
+            StandIn.Until(Function() False, 1)
+            AddHandler c.ReadValue_, Sub(s, id, x) Reads += 1
+            c.Value_(1) = "99"
+            Assert.True(StandIn.Until(Function() StandIn.Holding(710) = 99))
+            StandIn.Until(Function() False, 1)
+            Assert.Equal(0, Reads)
+            c.GroupEnable_("G2") = True
+            Assert.True(StandIn.Until(Function() Reads > 2))
+            Assert.Equal("99", v(1))
         End Using
     End Sub
 

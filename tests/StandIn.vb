@@ -54,9 +54,38 @@ Public Class StandIn
             Dim St As String = Array.Find(Stations, Function(x) x.StartsWith(f(0) & "'"))
             Lines.Add("Tag¶" & St & "¶" & f(1) & "¶" & f(2) & "¶" & f(3) & "¶" & f(4) & "¶" & f(5) & "¶0¶")
         Next
+        Directory.CreateDirectory(Dir)
         Dim FileName As String = Path.Combine(Dir, Guid.NewGuid().ToString() & ".rtu")
         File.WriteAllLines(FileName, Lines.ToArray())
         Return FileName
+    End Function
+
+    ''' <summary>
+    ''' The stand-in's holding register a, asked over Modbus TCP as a second master would ask it.
+    ''' </summary>
+    Public Shared Function Holding(ByVal a As Integer) As Integer
+        Using t As New Net.Sockets.TcpClient("127.0.0.1", TcpPort)
+            Dim s = t.GetStream(), r(10) As Byte, n As Integer
+            s.Write({0, 1, 0, 0, 0, 6, 1, 3, CByte(a >> 8), CByte(a And 255), 0, 1}, 0, 12)
+            Do While n < r.Length
+                n += s.Read(r, n, r.Length - n)
+            Loop
+            Return r(9) * 256 + r(10)
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' The control's tag table, a line a row, its columns joined by "|".
+    ''' </summary>
+    Public Shared Function Tablo(ByVal c As RtuServer.RtuServer_) As String
+        Dim s As String = ""
+        For Each r As DataGridViewRow In c.DataGridView2.Rows
+            For k = 0 To 7
+                s &= r.Cells(k).Value & "|"
+            Next
+            s &= vbLf
+        Next
+        Return s
     End Function
 
     ''' <summary>

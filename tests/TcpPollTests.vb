@@ -47,4 +47,19 @@ Public Class TcpPollTests
             Assert.Equal("1123", v(0))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub GroupSwitchedOffBeforeConnectingReadsNothingAndStillWrites()
+        Dim v As New Dictionary(Of UInteger, String), SetErr As Boolean
+        Using c = Tcp(Live, v, Sub(x) x.GroupEnable_("G1") = False)
+            AddHandler c.SetErr_, Sub(s, id) SetErr = True
+            c.Value_(1) = "70001"
+            Assert.True(StandIn.Until(Function() StandIn.Holding(300) * 65536 + StandIn.Holding(301) = 70001))
+            StandIn.Until(Function() False, 1)
+            Assert.Equal(0, v.Count)
+            Assert.False(SetErr)
+            c.GroupEnable_("G1") = True
+            Assert.True(StandIn.Until(Function() v.Count = 2))
+        End Using
+    End Sub
 End Class

@@ -6,6 +6,8 @@ Partial Public Class RtuServer_
     Dim AutoStart As Boolean
     ' Tur counts the passes over the tag table; a group with "Cycle N" is read when Tur Mod N = 0.
     Dim Tur As Integer
+    ' True while a block of a group switched on is there to be read.
+    Dim BlokVar As Boolean
 
     Private Sub Connect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Connect.Click
         MpiConnect()
@@ -200,24 +202,49 @@ Partial Public Class RtuServer_
 
     ''' <summary>
     ''' Moves RowNo_ to the next block that is due. Reaching the end of the table starts a new pass.
+    ''' With every group switched off there is none: BlokVar is False, and RowNo_ stays on a row,
+    ''' where the reply to a write looks for its station.
     ''' </summary>
     Private Sub SonrakiBlok()
         Dim Row As Integer = RowNo_
+        RowNo_ = Math.Max(RowNo_, 0)
+        BlokVar = Enumerable.Range(0, DataGridView2.RowCount).Any(AddressOf Acik)
+        If Not BlokVar Then Exit Sub
         For n As Integer = 1 To DataGridView2.RowCount * 10001
             Row += 1
             If Row >= DataGridView2.RowCount Then
                 Row = 0
                 Tur += 1
             End If
-            If DataGridView2.Rows(Row).Cells(8).Value <> "" Then
-                Dim x As Integer = Array.IndexOf(GroupName, DataGridView2.Rows(Row).Cells(1).Value)
-                If Not (x > -1 AndAlso GroupEnable(x)) AndAlso Tur Mod Math.Max(1, Val(Mid(DataGridView2.Rows(Row).Cells(2).Value, 7))) = 0 Then
-                    RowNo_ = Row
-                    Exit Sub
-                End If
+            If Acik(Row) AndAlso Tur Mod Math.Max(1, Val(Mid(DataGridView2.Rows(Row).Cells(2).Value, 7))) = 0 Then
+                RowNo_ = Row
+                Exit Sub
             End If
         Next
     End Sub
+
+    ' True when the row starts a block and its group is switched on.
+    Private Function Acik(ByVal Row As Integer) As Boolean
+        Dim x As Integer = Array.IndexOf(GroupName, DataGridView2.Rows(Row).Cells(1).Value)
+        Return DataGridView2.Rows(Row).Cells(8).Value <> "" AndAlso Not (x > -1 AndAlso GroupEnable(x))
+    End Function
+
+    ''' <summary>
+    ''' True when a request is due: the write of slot YazSıra, or a block to read. Modbus writes
+    ''' only coils and holding registers: a write to another tag is given up first, with no request,
+    ''' and the queue goes on with the next slot. While no group is on, the groups are looked at
+    ''' again each time.
+    ''' </summary>
+    Private Function IstekVar() As Boolean
+        Dim Adr, Boy As Integer
+        Do While YazVar(YazSıra)
+            Dim S As Integer = Sinif(YazRowNo(YazSıra), Adr, Boy)
+            If S = 1 Or S = 4 Then Exit Do
+            YazmaBirak()
+        Loop
+        If Not BlokVar Then SonrakiBlok()
+        Return YazVar(YazSıra) Or BlokVar
+    End Function
 
     ''' <summary>
     ''' Decodes the reply in Byt_ (data from Byt_(3)) for every tag of the block at RowNo_, then
@@ -345,8 +372,16 @@ Partial Public Class RtuServer_
     ''' </summary>
     Private Sub SendHata(ByVal TimedOut As Boolean)
         On Error Resume Next
+        If Tekrar(DataGridView2.Rows(YazRowNo(YazSıra)).Cells(0).Value) Then Exit Sub
+        YazmaBirak()
+    End Sub
+
+    ''' <summary>
+    ''' Gives up the write of slot YazSıra with SetErr_ and takes the next slot.
+    ''' </summary>
+    Private Sub YazmaBirak()
+        On Error Resume Next
         Dim Row As Integer = YazRowNo(YazSıra)
-        If Tekrar(DataGridView2.Rows(Row).Cells(0).Value) Then Exit Sub
         ReadValueBlok(Row) = False
         YazVar(YazSıra) = False
         YazRowNo(YazSıra) = -1

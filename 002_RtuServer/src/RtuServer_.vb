@@ -296,6 +296,8 @@ HataVar:
         End If
 
 
+        ' With nothing to send, the next tick looks again and has no reply to take.
+        If Not IstekVar() Then QueryWait = 0 : TcpNext = True : Exit Sub
         ' A pending write always goes before the cyclic poll, which sends the row's cell 8 text.
         If Not YazVar(YazSıra) Then
             SendTcpString = DataGridView2.Rows(RowNo_).Cells(8).Value
@@ -501,6 +503,8 @@ Sorgu:
 
 
                 Else
+                    ' With nothing to send, the next tick looks again.
+                    If Not IstekVar() Then Exit Sub
                     If Not YazVar(YazSıra) Then
                         SerialPort1.Write(DataGridView2.Rows(RowNo_).Cells(8).Value)
                         QueryWait = 0
