@@ -44,6 +44,14 @@ Public Class ComTests
             Assert.Equal({"Validating", "Validated"}, olay)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TagListErrGivesTheControlsAnswer()
+        Using Rtu As New RTUSrv_COM
+            Rtu.LoadSettings_ = StandIn.Project("Mod.TcpIp'127.0.0.1,15999,100,200", {RtuPollTests.Station1}, {"Station 1|G1|Cycle 1|70000|H|Usigned int16"})
+            Assert.False(Rtu.TagListErr_())
+        End Using
+    End Sub
 End Class
 
 <Collection("StandIn")>

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports RtuServer
 Imports Xunit
@@ -15,90 +14,58 @@ Public Class EditingTests
 
     Private ReadOnly Host As New Form With {.Width = 800, .Height = 500}
     Private ReadOnly C As New RtuServer_ With {.Dock = DockStyle.Fill}
-    ' Each modal dialog that comes up takes the next answer; one with none left is cancelled,
-    ' so a stuck dialog can't hang the run.
-    Private ReadOnly Cevap As New Queue(Of Action(Of Form))
-    Private WithEvents Saat As New Timer With {.Interval = 50}
+    Private ReadOnly D As New Kullanici
 
     Public Sub New()
         Host.Controls.Add(C)
         Host.Show()
         C.TreeviewMenu_ = True
         C.DataGridMenu_ = True
-        Saat.Start()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Saat.Stop()
+        D.Dispose()
         Host.Dispose()
-    End Sub
-
-    Private Sub Saat_Tick(sender As Object, e As EventArgs) Handles Saat.Tick
-        For Each f As Form In Application.OpenForms
-            If f.Modal AndAlso f.Visible Then
-                If Cevap.Count > 0 Then Cevap.Dequeue()(f) Else f.DialogResult = DialogResult.Cancel
-                Exit Sub
-            End If
-        Next
-    End Sub
-
-    ' Fills the next dialog, then presses its button.
-    Private Sub Cevapla(Of T As Form)(doldur As Action(Of T), Optional tus As String = "OK")
-        Cevap.Enqueue(Sub(f)
-                          If doldur IsNot Nothing Then doldur(CType(f, T))
-                          Bas(f, tus)
-                      End Sub)
-    End Sub
-
-    ' Presses the dialog's button with this text, the message box's too.
-    Private Shared Sub Bas(f As Control, text As String)
-        For Each b As Control In f.Controls
-            If TypeOf b Is Button AndAlso b.Text = text Then CType(b, Button).PerformClick() : Exit Sub
-            Bas(b, text)
-        Next
-    End Sub
-
-    Private Shared Sub Fire(target As Object, name As String, args As EventArgs)
-        target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {args.GetType()}, Nothing).Invoke(target, {args})
     End Sub
 
     ' A click on a tree node; a right click opens the tree menu, whose item is then clicked.
     Private Sub Tikla(node As TreeNode, Optional item As ToolStripItem = Nothing)
         C.TreeView1.SelectedNode = node
-        Fire(C.TreeView1, "OnMouseUp", New MouseEventArgs(If(item Is Nothing, MouseButtons.Left, MouseButtons.Right), 1, 1000, 1000, 0))
+        Kullanici.Fire(C.TreeView1, "OnMouseUp", New MouseEventArgs(If(item Is Nothing, MouseButtons.Left, MouseButtons.Right), 1, 1000, 1000, 0))
         If item Is Nothing Then Exit Sub
         Assert.True(C.GroupMenu.Visible AndAlso item.Available)
         item.PerformClick()
         C.GroupMenu.Close()
     End Sub
 
-    ' Types text into a cell of the view, a new row's cell when row is -1.
-    Private Sub Yaz(row As Integer, col As Integer, text As String)
-        Dim g As DataGridView = C.DataGridView1
-        If row < 0 Then row = g.RowCount - 1
-        g.CurrentCell = g.Rows(row).Cells(col)
-        g.BeginEdit(True)
-        g.EditingControl.Text = text
-        g.EndEdit()
-        Application.DoEvents()
+    Private Sub Yaz(row As Integer, col As Integer, text As String, Optional Bitir As Boolean = True)
+        Kullanici.Yaz(C.DataGridView1, row, col, text, Bitir)
     End Sub
 
-    Private Function Tablo() As String
-        Dim s As String = ""
-        For Each r As DataGridViewRow In C.DataGridView2.Rows
-            For k = 0 To 7
-                s &= r.Cells(k).Value & "|"
-            Next
-            s &= vbLf
-        Next
-        Return s
+    ' Station 1 with the groups Inputs and Outputs, Station 3 with Clock; the network shown.
+    Private Function Proje() As TreeNode
+        C.LoadSettings_ = StandIn.Project("Mod.TcpIp'127.0.0.1,15999,100,200", {RtuPollTests.Station1, "Station 3'3,1,Enb.,120,120,120,120,FH,0"},
+            {"Station 1|Inputs|Cycle 1|30001|Level|Usigned int16", "Station 1|Inputs|Cycle 1|30002|Flow|Usigned int16",
+             "Station 1|Inputs|Cycle 1|10001|Alarm|Boolean", "Station 1|Outputs|Cycle 1|1|Pump|Boolean",
+             "Station 1|Outputs|Cycle 1|40001|SetPoint|Signed int16", "Station 3|Clock|Cycle 1|40010|Time|Usigned int16",
+             "Station 3|Clock|Cycle 1|40012|Day|Usigned int16"})
+        Return C.TreeView1.Nodes(0)
     End Function
+
+    ' Saves the project and gives each saved tag as "group name", in the file's order.
+    Private Function Kaydedilen() As String()
+        Dim Dosya As String = IO.Path.Combine(StandIn.Dir, "kayit.rtu")
+        C.SaveSettings_(Dosya)
+        Return IO.File.ReadAllLines(Dosya).Where(Function(l) l.StartsWith("Tag¶")).Select(Function(l) l.Split("¶"c)(2) & " " & l.Split("¶"c)(5)).ToArray()
+    End Function
+
+    Private Shared ReadOnly Hepsi() As String = {"Inputs Level", "Inputs Flow", "Inputs Alarm", "Outputs Pump", "Outputs SetPoint", "Clock Time", "Clock Day"}
 
     ' A network with the dialog's defaults, a station and a group, with the group shown.
     Private Function Grup() As TreeNode
-        Cevapla(Of Form)(Nothing)
+        D.Cevapla(Of Form)(Nothing)
         Tikla(Nothing, C.AddNet)
-        Cevapla(Of Form)(Nothing)
+        D.Cevapla(Of Form)(Nothing)
         Tikla(C.TreeView1.Nodes(0), C.AddToolStripMenuItem)
         Tikla(C.TreeView1.Nodes(0).Nodes(0), C.AddGroup)
         Tikla(C.TreeView1.Nodes(0).Nodes(0).Nodes(0))
@@ -107,18 +74,18 @@ Public Class EditingTests
 
     <Fact>
     Public Sub NetworkAddedThenItsPropertiesChanged()
-        Cevapla(Of NetProperties)(Sub(n) n.ComboBox1.Text = "COM7")
+        D.Cevapla(Of NetProperties)(Sub(n) n.ComboBox1.Text = "COM7")
         Tikla(Nothing, C.AddNet)
         Assert.Equal("Mod.Rtu'COM7,9600,None,1,None,100,500", C.TreeView1.Nodes(0).Text)
 
         Dim Oku As String = ""
-        Cevap.Enqueue(Sub(f)
+        D.Cevap.Enqueue(Sub(f)
                           Dim n = CType(f, NetProperties)
                           Oku = n.ComboBox2.Text & n.ComboBox3.Text & n.NumericUpDown1.Value
                           n.ModbusTcp.Checked = True
                           n.NumericUpDown3.Value = 1502
                           n.NumericUpDown2.Value = 250
-                          Bas(f, "OK")
+                          Kullanici.Bas(f, "OK")
                       End Sub)
         Tikla(C.TreeView1.Nodes(0), C.PropertiesNet)
         Assert.Equal("9600None500", Oku)
@@ -134,16 +101,16 @@ Public Class EditingTests
         Assert.Equal("Station 1'0,2,Enb.,120,120,120,120,FH,0", st.Text)
         Yaz(-1, 0, "40001")
         ' The station's click carries the group's tag into the table.
-        Cevapla(Of StationProperties)(Sub(s) s.NumericUpDown5.Value = 7)
+        D.Cevapla(Of StationProperties)(Sub(s) s.NumericUpDown5.Value = 7)
         Tikla(st, C.StationPropertiesTool)
         Assert.Equal("Station 1'7,2,Enb.,120,120,120,120,FH,0", st.Text)
-        Assert.Equal(st.Text & "|Group 1|Cycle 1|40001|Tag 1|Usigned int16|0||" & vbLf, Tablo())
+        Assert.Equal(st.Text & "|Group 1|Cycle 1|40001|Tag 1|Usigned int16|0||" & vbLf, StandIn.Tablo(C))
         Assert.Equal("Tag 1", C.DataGridView1.Rows(0).Cells(1).Value)
 
-        Cevapla(Of Form)(Nothing)
+        D.Cevapla(Of Form)(Nothing)
         Tikla(st, C.DEleToolStripMenuItem)
         Assert.Equal(0, C.TreeView1.Nodes(0).Nodes.Count)
-        Assert.Equal("", Tablo())
+        Assert.Equal("", StandIn.Tablo(C))
     End Sub
 
     <Fact>
@@ -151,15 +118,15 @@ Public Class EditingTests
         Grup()
         Dim Renk As New List(Of Color)
         ' Name in use, then address in use: the dialog comes back each time, the field marked.
-        Cevapla(Of StationProperties)(Sub(s) s.TextBox1.Text = "Station 1")
-        Cevap.Enqueue(Sub(f)
+        D.Cevapla(Of StationProperties)(Sub(s) s.TextBox1.Text = "Station 1")
+        D.Cevap.Enqueue(Sub(f)
                           Dim s = CType(f, StationProperties)
                           Renk.Add(s.TextBox1.BackColor)
                           s.TextBox1.Text = "Station 2"
                           s.NumericUpDown5.Value = 0
-                          Bas(f, "OK")
+                          Kullanici.Bas(f, "OK")
                       End Sub)
-        Cevapla(Of StationProperties)(Sub(s) Renk.Add(s.NumericUpDown5.BackColor), "Cancel")
+        D.Cevapla(Of StationProperties)(Sub(s) Renk.Add(s.NumericUpDown5.BackColor), "Cancel")
         Tikla(C.TreeView1.Nodes(0), C.AddToolStripMenuItem)
         Assert.Equal({Color.Salmon, Color.Salmon}, Renk)
         Assert.Equal(1, C.TreeView1.Nodes(0).Nodes.Count)
@@ -173,16 +140,16 @@ Public Class EditingTests
         Tikla(g.Parent)
         Tikla(g, C.NameAc)
         C.NameSec.Text = "Pumps"
-        Fire(C.NameSec, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Kullanici.Fire(C.NameSec, "OnKeyDown", New KeyEventArgs(Keys.Enter))
         Tikla(g, C.CycleAc)
         C.CycleSec.Text = "5"
-        Fire(C.CycleSec, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Kullanici.Fire(C.CycleSec, "OnKeyDown", New KeyEventArgs(Keys.Enter))
         Assert.Equal("Pumps'Cycle 5", g.Text)
-        Assert.Equal(g.Parent.Text & "|Pumps|Cycle 5|40001|Tag 1|Usigned int16|0||" & vbLf, Tablo())
+        Assert.Equal(g.Parent.Text & "|Pumps|Cycle 5|40001|Tag 1|Usigned int16|0||" & vbLf, StandIn.Tablo(C))
 
         Tikla(g, C.DeleteGroup)
         Assert.Equal(0, C.TreeView1.Nodes(0).Nodes(0).Nodes.Count)
-        Assert.Equal("", Tablo())
+        Assert.Equal("", StandIn.Tablo(C))
     End Sub
 
     <Fact>
@@ -206,7 +173,7 @@ Public Class EditingTests
         Yaz(-1, 0, "40002")
         Yaz(-1, 0, "40003")
         Dim v = C.DataGridView1
-        Fire(v, "OnMouseClick", New MouseEventArgs(MouseButtons.Right, 1, 10, 10, 0))
+        Kullanici.Fire(v, "OnMouseClick", New MouseEventArgs(MouseButtons.Right, 1, 10, 10, 0))
         Assert.True(C.DataGridMenu.Visible)
         v.CurrentCell = v.Rows(0).Cells(0)
         v.Rows(0).Selected = True
@@ -227,15 +194,75 @@ Public Class EditingTests
         Try
             C.SaveSettings_(Dosya)
             Dim Agac As String = C.TreeView1.Nodes(0).Text & g.Parent.Text & g.Text
-            Dim Eski As String = Tablo()
+            Dim Eski As String = StandIn.Tablo(C)
             Assert.Equal(2, C.DataGridView2.RowCount)
             C.LoadSettings_ = Dosya
             Dim n = C.TreeView1.Nodes(0)
             Assert.Equal(Agac, n.Text & n.Nodes(0).Text & n.Nodes(0).Nodes(0).Text)
-            Assert.Equal(Eski, Tablo())
+            Assert.Equal(Eski, StandIn.Tablo(C))
             Assert.Equal(2, C.DataGridView1.RowCount)
         Finally
             IO.File.Delete(Dosya)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RepeatedNameIsRefusedUntilItsTwinIsDeleted()
+        Grup()
+        Yaz(-1, 0, "40001")
+        Yaz(-1, 0, "40002")
+        Yaz(1, 1, "Tag 1")
+        ' The mark typed in the group goes into the table with its row.
+        Assert.False(C.TagListErr_())
+        C.DataGridView1.CurrentCell = C.DataGridView1.Rows(0).Cells(0)
+        C.DataGridView1.Rows(0).Selected = True
+        C.DeleteToolStripMenuItem.PerformClick()
+        Assert.Equal("", C.DataGridView1.Rows(0).Cells(1).ErrorText)
+        Assert.True(C.TagListErr_())
+    End Sub
+
+    <Fact>
+    Public Sub GroupDeletedLeavesTheNextGroupItsTags()
+        Dim Ag = Proje()
+        Tikla(Ag.Nodes(0).Nodes(0), C.DeleteGroup)
+        Assert.Same(Ag.Nodes(0), C.TreeView1.SelectedNode)
+        Assert.Equal(Hepsi.Skip(3), Kaydedilen())
+    End Sub
+
+    <Fact>
+    Public Sub SelectionMovedByTheKeyboardChangesTheView()
+        Dim Ag = Proje()
+        Tikla(Ag.Nodes(1).Nodes(0))
+        Kullanici.Fire(C.TreeView1, "OnKeyDown", New KeyEventArgs(Keys.Up))
+        Kullanici.Fire(C.TreeView1, "OnKeyDown", New KeyEventArgs(Keys.Up))
+        Assert.Same(Ag.Nodes(0).Nodes(1), C.TreeView1.SelectedNode)
+        Assert.Equal("Pump", C.DataGridView1.Rows(0).Cells(1).Value)
+        Assert.Equal(Hepsi, Kaydedilen())
+    End Sub
+
+    <Fact>
+    Public Sub CellStillBeingEditedGoesBackWithItsRow()
+        Dim Ag = Proje()
+        Tikla(Ag.Nodes(0).Nodes(0))
+        Yaz(-1, 0, "5", False)
+        Tikla(Ag.Nodes(1))
+        Tikla(Ag.Nodes(0).Nodes(0))
+        Assert.Equal({"Level", "Flow", "Alarm", "Tag 1"}, Enumerable.Range(0, 4).Select(Function(i) C.DataGridView1.Rows(i).Cells(1).Value))
+        Assert.Equal(Hepsi.Take(3).Concat({"Inputs Tag 1"}).Concat(Hepsi.Skip(3)), Kaydedilen())
+    End Sub
+
+    <Fact>
+    Public Sub ConnectingLocksTheGroupView()
+        Dim Ag = Proje()
+        Tikla(Ag.Nodes(0).Nodes(0))
+        Assert.True(C.DataGridView1.AllowUserToAddRows)
+        C.Connect_ = True
+        Try
+            Assert.True(C.Connect_)
+            Assert.False(C.DataGridView1.AllowUserToAddRows)
+            Assert.True(C.DataGridView1.Columns(0).ReadOnly)
+        Finally
+            C.Connect_ = False
         End Try
     End Sub
 End Class

@@ -421,10 +421,11 @@ Partial Public Class RtuServer_
         ' Group data is removed while the node text is still available, before the node is taken
         ' out of the tree.
         GroupGotur(TreeView1.SelectedNode.Text)
-        ' Mono selects no node after the selected one is removed: its station is taken.
+        ' Mono selects the next sibling, or no node, after the selected one is removed: its
+        ' station is taken, as the lines below expect.
         Dim Ust As TreeNode = TreeView1.SelectedNode.Parent
         TreeView1.SelectedNode.Remove()
-        If TreeView1.SelectedNode Is Nothing Then TreeView1.SelectedNode = Ust
+        TreeView1.SelectedNode = Ust
         '......
         If TreeView1.SelectedNode.Level = 1 Then
             DataGridView1.Columns(0).ReadOnly = True

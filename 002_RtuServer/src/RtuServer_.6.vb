@@ -92,9 +92,9 @@ Partial Public Class RtuServer_
     '------------------------------------------------
     Public Function TagListErr_()
         On Error Resume Next
-        ' While the Connect button is enabled, the grid is not checked and the result is always
-        ' True.
-        If Connect.Enabled = True Then Return True
+        ' While connected (the Connect button disabled), the grid is not checked and the result is
+        ' always True.
+        If Connect.Enabled = False Then Return True
 
         If TreeView1.SelectedNode.Level = 2 Then
             Call GroupGotur(TreeView1.SelectedNode.Text)

@@ -40,6 +40,13 @@ Partial Public Class RtuServer_
     ''' view is open for editing while offline.
     ''' </summary>
     Private Sub Kilit(ByVal Kilitli As Boolean)
+        ' Mono holds a row typed into the new-row placeholder as still being added until an edit
+        ' ends on the placeholder itself, and a later AllowUserToAddRows then takes the view's last
+        ' real row for the placeholder. That edit is ended there first.
+        If DataGridView1.NewRowIndex > -1 Then
+            DataGridView1.CurrentCell = DataGridView1.Rows(DataGridView1.NewRowIndex).Cells(0)
+            DataGridView1.CancelEdit()
+        End If
         DataGridView1.Columns(0).ReadOnly = Kilitli
         DataGridView1.Columns(1).ReadOnly = Kilitli
         DataGridView1.Columns(2).ReadOnly = Kilitli
@@ -52,7 +59,11 @@ Partial Public Class RtuServer_
         Dim Tip As Object = DataGridView2.Rows(i).Cells(5).Value
         ' The type column is a combo box, which raises DataError on a value outside its list.
         If Not Column3.Items.Contains(Tip) Then Tip = Nothing
-        DataGridView1.Rows.Add(DataGridView2.Rows(i).Cells(3).Value, DataGridView2.Rows(i).Cells(4).Value, Tip, DataGridView2.Rows(i).Cells(6).Value, DataGridView2.Rows(i).Cells(7).Value)
+        Dim Yeni As Integer = DataGridView1.Rows.Add(DataGridView2.Rows(i).Cells(3).Value, DataGridView2.Rows(i).Cells(4).Value, Tip, DataGridView2.Rows(i).Cells(6).Value, DataGridView2.Rows(i).Cells(7).Value)
+        ' The check's marks come with the row, so that the user sees which row to mend.
+        For Each k In New Integer() {0, 1, 2, 4}
+            DataGridView1.Rows(Yeni).Cells(k).ErrorText = DataGridView2.Rows(i).Cells(k + 3).ErrorText
+        Next
     End Sub
 
     ' Every row in DataGridView2's order, so that row indices of the two tables match.
@@ -121,6 +132,10 @@ Partial Public Class RtuServer_
         For Each Satir As DataGridViewRow In DataGridView1.Rows
             If Not Satir.IsNewRow Then
                 DataGridView2.Rows.Insert(Yer, Istasyon, Ad(0), Ad(1), Satir.Cells(0).Value, Satir.Cells(1).Value, Satir.Cells(2).Value, Satir.Cells(3).Value, Satir.Cells(4).Value)
+                ' The marks go back too, as KayitGetir carries them: view columns 0, 1, 2, 4 to 3, 4, 5, 7.
+                For Each k In New Integer() {0, 1, 2, 4}
+                    DataGridView2.Rows(Yer).Cells(k + 3).ErrorText = Satir.Cells(k).ErrorText
+                Next
                 Yer += 1
             End If
         Next
@@ -137,11 +152,19 @@ Partial Public Class RtuServer_
         Return Isaret & Ms \ &H36EE80 & AyracTime & (Ms \ &HEA60) Mod 60 & AyracTime & (Ms \ 1000) Mod 60 & "." & Ms Mod 1000
     End Function
 
-    Private Sub TreeView1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TreeView1.MouseUp
-        RaiseEvent MouseUp(Me, e)
-        ' A right click does not move the selection, so the node under the mouse is taken here.
-        If e.Button = MouseButtons.Right And Not TreeView1.GetNodeAt(e.X, e.Y) Is Nothing Then TreeView1.SelectedNode = TreeView1.GetNodeAt(e.X, e.Y)
-        Dim Node As TreeNode = TreeView1.SelectedNode
+    ' The view is about to change: a cell still being edited is committed and checked while its
+    ' node is still the selected one, so that its row goes back whole, with its name.
+    Private Sub TreeView1_BeforeSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles TreeView1.BeforeSelect
+        If DataGridView1.IsCurrentCellInEditMode Then
+            DataGridView1.EndEdit()
+            HataKontrol()
+        End If
+    End Sub
+
+    ' The view always shows the selected node's rows, however the selection moved: a click, the
+    ' keyboard, or the tree itself after a node was removed.
+    Private Sub TreeView1_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
+        Dim Node As TreeNode = e.Node
         If Not Node Is Nothing AndAlso Node.Text <> NodeOld_ Then
             ' The group shown so far goes back into the table before the view changes.
             If SelectNode = 2 Then GroupGotur(NodeOld_)
@@ -155,6 +178,16 @@ Partial Public Class RtuServer_
                 GroupGetir(Node.Text)
             End If
         End If
+    End Sub
+
+    Private Sub TreeView1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TreeView1.MouseUp
+        RaiseEvent MouseUp(Me, e)
+        ' A right click does not move the selection, so the node under the mouse is taken here.
+        If e.Button = MouseButtons.Right And Not TreeView1.GetNodeAt(e.X, e.Y) Is Nothing Then TreeView1.SelectedNode = TreeView1.GetNodeAt(e.X, e.Y)
+        Dim Node As TreeNode = TreeView1.SelectedNode
+        ' A node renamed since it was shown (its Properties, the host's setters) is shown anew, so
+        ' that NodeOld_ holds its text.
+        TreeView1_AfterSelect(TreeView1, New TreeViewEventArgs(Node))
         ' Every item of the menu edits the tree, so it opens only offline.
         If e.Button = MouseButtons.Right And GroupMenuEnb And Connect.Enabled Then
             Dim Seviye As Integer = -1
@@ -225,6 +258,8 @@ Partial Public Class RtuServer_
         For Each Satir As DataGridViewRow In DataGridView1.SelectedRows
             If Not Satir.IsNewRow Then DataGridView1.Rows.Remove(Satir)
         Next
+        ' A name that was repeated may stand alone now, which the check clears.
+        HataKontrol()
     End Sub
 
 End Class

@@ -68,6 +68,8 @@ Partial Public Class RtuServer_
         End Try
         Connect.Enabled = False
         DisConnect.Enabled = True
+        ' A group's view is open for editing only offline.
+        Kilit(True)
         RaiseEvent Connected_(Me, True)
     End Sub
 

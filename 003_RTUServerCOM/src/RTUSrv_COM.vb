@@ -498,9 +498,7 @@ Imports System.Security.Permissions
         Return RtuServer_1.TagList_
     End Function
     Public Function TagListErr_()
-        ' The host always gets True back, whatever the inner call does.
-        RtuServer_1.TagListErr_()
-        Return True
+        Return RtuServer_1.TagListErr_()
     End Function
 
     Public Sub NotAvailableTagName(ByVal TagName As String)
