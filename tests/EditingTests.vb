@@ -240,29 +240,56 @@ Public Class EditingTests
         Assert.Equal(Hepsi, Kaydedilen())
     End Sub
 
+    ' A click on the tree: the grid ends its edit as it loses focus, and no message is pumped
+    ' before the selection moves.
     <Fact>
-    Public Sub CellStillBeingEditedGoesBackWithItsRow()
+    Public Sub RowTypedWhenTheTreeIsClickedGoesBackWholeAndChecked()
         Dim Ag = Proje()
         Tikla(Ag.Nodes(0).Nodes(0))
         Yaz(-1, 0, "5", False)
+        C.DataGridView1.EndEdit()
         Tikla(Ag.Nodes(1))
-        Tikla(Ag.Nodes(0).Nodes(0))
-        Assert.Equal({"Level", "Flow", "Alarm", "Tag 1"}, Enumerable.Range(0, 4).Select(Function(i) C.DataGridView1.Rows(i).Cells(1).Value))
         Assert.Equal(Hepsi.Take(3).Concat({"Inputs Tag 1"}).Concat(Hepsi.Skip(3)), Kaydedilen())
+        Tikla(Ag.Nodes(1).Nodes(0))
+        Yaz(-1, 0, "99999", False)
+        C.DataGridView1.EndEdit()
+        Tikla(Ag.Nodes(1))
+        Assert.False(C.TagListErr_())
+        Tikla(Ag.Nodes(1).Nodes(0))
+        Assert.Equal("Wrong Address!", C.DataGridView1.Rows(2).Cells(0).ErrorText)
     End Sub
 
     <Fact>
-    Public Sub ConnectingLocksTheGroupView()
+    Public Sub ConnectTakesTheRowBeingTypedAndLocksTheViewUntilDisconnect()
         Dim Ag = Proje()
         Tikla(Ag.Nodes(0).Nodes(0))
-        Assert.True(C.DataGridView1.AllowUserToAddRows)
+        Yaz(-1, 0, "40007", False)
         C.Connect_ = True
         Try
             Assert.True(C.Connect_)
+            Assert.Contains("|Inputs|Cycle 1|40007|Tag 1|Usigned int16|", StandIn.Tablo(C))
             Assert.False(C.DataGridView1.AllowUserToAddRows)
             Assert.True(C.DataGridView1.Columns(0).ReadOnly)
         Finally
             C.Connect_ = False
         End Try
+        Assert.True(C.DataGridView1.AllowUserToAddRows)
+        Assert.False(C.DataGridView1.Columns(0).ReadOnly)
+    End Sub
+
+    <Fact>
+    Public Sub MarkGoesWhenTheTwinInAnotherGroupIsDeletedAndTheGroupIsShown()
+        Dim Ag = Proje()
+        Tikla(Ag.Nodes(1).Nodes(0))
+        Yaz(-1, 0, "40040")
+        Yaz(2, 1, "Flow")
+        Assert.Equal("Same Tag name detection!", C.DataGridView1.Rows(2).Cells(1).ErrorText)
+        Tikla(Ag.Nodes(0).Nodes(0))
+        C.DataGridView1.CurrentCell = C.DataGridView1.Rows(1).Cells(0)
+        C.DataGridView1.Rows(1).Selected = True
+        C.DeleteToolStripMenuItem.PerformClick()
+        Tikla(Ag.Nodes(1).Nodes(0))
+        Assert.Equal("", C.DataGridView1.Rows(2).Cells(1).ErrorText)
+        Assert.True(C.TagListErr_())
     End Sub
 End Class

@@ -85,6 +85,7 @@ Public Class Form1Tests
         Dim Yeni As String = Path.Combine(StandIn.Dir, Guid.NewGuid().ToString() & ".rtu")
         K.Dosya(Yeni, "Save")
         F.Button8.PerformClick()
+        Yukle(StandIn.Project(Rtu, {RtuPollTests.Station1}, {"Station 1|G9|Cycle 1|40001|X|Usigned int16"}))
         Yukle(Yeni)
         Assert.Equal(Yeni, c.FileName_)
         Assert.Equal(Agac, c.TreeView1.Nodes(0).Text & c.TreeView1.Nodes(0).Nodes(1).Nodes(0).Text)

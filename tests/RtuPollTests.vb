@@ -121,6 +121,30 @@ Public Class RtuPollTests
         End Using
     End Sub
 
+    ' A write cell left in edit in one group's view when another group is shown: its own tag is
+    ' written, no tag of the other group.
+    <Fact>
+    Public Sub ViewChangedWhileAWriteCellIsEditedWritesNoOtherTag()
+        Dim v As New Dictionary(Of UInteger, String)
+        Using c = Rtu({"Station 1|G1|Cycle 1|40901|A|Usigned int16", "Station 1|G2|Cycle 1|40902|B|Usigned int16"}, v), f As New Form
+            f.Controls.Add(c)
+            f.Show()
+            Dim G = c.TreeView1.Nodes(0).Nodes(0).Nodes
+            c.TreeView1.SelectedNode = G(1)
+            Kullanici.Yaz(c.DataGridView1, 0, 4, "77")
+            ' Read back, so the write is over.
+            Assert.True(StandIn.Until(Function() v.ContainsKey(1) AndAlso v(1) = "77"))
+            StandIn.SetHolding(901, 5)
+            c.TreeView1.SelectedNode = G(0)
+            Kullanici.Yaz(c.DataGridView1, 0, 4, "33", False)
+            c.DataGridView1.EndEdit()
+            c.TreeView1.SelectedNode = G(1)
+            Assert.True(StandIn.Until(Function() StandIn.Holding(900) = 33, 3))
+            StandIn.Until(Function() StandIn.Holding(901) <> 5, 1)
+            Assert.Equal(5, StandIn.Holding(901))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AutoStartConnectsALoadedProject()
         Using c As New RtuServer.RtuServer_

@@ -75,6 +75,17 @@ Public Class StandIn
     End Function
 
     ''' <summary>
+    ''' The stand-in's holding register a set to v (function 6), as a second master would set it.
+    ''' </summary>
+    Public Shared Sub SetHolding(ByVal a As Integer, ByVal v As Integer)
+        Using t As New Net.Sockets.TcpClient("127.0.0.1", TcpPort)
+            Dim s = t.GetStream(), r(11) As Byte
+            s.Write({0, 1, 0, 0, 0, 6, 1, 6, CByte(a >> 8), CByte(a And 255), CByte(v >> 8), CByte(v And 255)}, 0, 12)
+            s.Read(r, 0, r.Length)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The control's tag table, a line a row, its columns joined by "|".
     ''' </summary>
     Public Shared Function Tablo(ByVal c As RtuServer.RtuServer_) As String

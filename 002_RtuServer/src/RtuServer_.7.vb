@@ -106,6 +106,8 @@ Partial Public Class RtuServer_
             If DataGridView2.Rows(i).Cells(0).Value = Istasyon And DataGridView2.Rows(i).Cells(1).Value = Ad(0) Then SatirGetir(i)
         Next
         SenkronYap()
+        ' Offline its rows are checked as Load checks the network's, so that no old mark stays.
+        If Connect.Enabled Then HataKontrol()
     End Sub
 
     Private Sub GroupGotur(ByVal GroupText As String)
@@ -152,13 +154,22 @@ Partial Public Class RtuServer_
         Return Isaret & Ms \ &H36EE80 & AyracTime & (Ms \ &HEA60) Mod 60 & AyracTime & (Ms \ 1000) Mod 60 & "." & Ms Mod 1000
     End Function
 
-    ' The view is about to change: a cell still being edited is committed and checked while its
-    ' node is still the selected one, so that its row goes back whole, with its name.
+    ' The view is about to change (Connect too): a cell still being edited is committed, and the
+    ' check its end of edit deferred runs now, while its node is still the selected one, so that
+    ' its row goes back whole, with its name, and a write goes to its own tag.
     Private Sub TreeView1_BeforeSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles TreeView1.BeforeSelect
-        If DataGridView1.IsCurrentCellInEditMode Then
-            DataGridView1.EndEdit()
-            HataKontrol()
-        End If
+        If DataGridView1.IsCurrentCellInEditMode Then DataGridView1.EndEdit()
+        BekleyenKontrol()
+    End Sub
+
+    ' True from an end of edit until its check has run.
+    Private Bekleyen As Boolean
+
+    ' The deferred check runs once, on the view it was made for.
+    Private Sub BekleyenKontrol()
+        If Not Bekleyen Then Exit Sub
+        Bekleyen = False
+        HataKontrol()
     End Sub
 
     ' The view always shows the selected node's rows, however the selection moved: a click, the
@@ -214,8 +225,9 @@ Partial Public Class RtuServer_
         row = e.RowIndex
         col = e.ColumnIndex
         ' Mono adds a row typed into the new-row placeholder only after this event, so the
-        ' check runs once the edit is over.
-        BeginInvoke(New MethodInvoker(AddressOf HataKontrol))
+        ' check runs once the edit is over, unless the view changes first.
+        Bekleyen = True
+        BeginInvoke(New MethodInvoker(AddressOf BekleyenKontrol))
     End Sub
 
     Private Sub DataGridView1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.MouseClick

@@ -20,6 +20,8 @@ Partial Public Class RtuServer_
     ''' </summary>
     Private Sub MpiConnect()
         If Connect.Enabled = False Or TreeView1.Nodes.Count = 0 Then Exit Sub
+        ' A row still being typed is committed and checked before its group goes back.
+        TreeView1_BeforeSelect(TreeView1, Nothing)
         If SelectNode = 2 Then GroupGotur(TreeView1.SelectedNode.Text)
         NetPropertDoldur()
         GrupListesiYap()
@@ -444,6 +446,8 @@ Partial Public Class RtuServer_
         Tcpilk = False
         Connect.Enabled = True
         DisConnect.Enabled = False
+        ' The group's view shown is open for editing again, as MpiConnect locked it.
+        If SelectNode = 2 Then Kilit(False)
         RaiseEvent Connected_(Me, False)
     End Sub
 
