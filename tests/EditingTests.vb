@@ -145,6 +145,11 @@ Public Class EditingTests
         C.CycleSec.Text = "5"
         Kullanici.Fire(C.CycleSec, "OnKeyDown", New KeyEventArgs(Keys.Enter))
         Assert.Equal("Pumps'Cycle 5", g.Text)
+        ' Enter keeps to the range that leaving the field keeps to.
+        C.CycleSec.Text = "500"
+        Kullanici.Fire(C.CycleSec, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Assert.Equal(Color.Salmon, C.CycleSec.BackColor)
+        Assert.Equal("Pumps'Cycle 5", g.Text)
         Assert.Equal(g.Parent.Text & "|Pumps|Cycle 5|40001|Tag 1|Usigned int16|0||" & vbLf, StandIn.Tablo(C))
 
         Tikla(g, C.DeleteGroup)
@@ -204,6 +209,22 @@ Public Class EditingTests
         Finally
             IO.File.Delete(Dosya)
         End Try
+    End Sub
+
+    ' Two networks, each with a station and a group, and a tag line with no value fields.
+    <Fact>
+    Public Sub ProjectWithTwoNetworksLoadsWholeAndTakesAStationInTheSecond()
+        Dim Dosya As String = IO.Path.Combine(StandIn.Dir, "iki.rtu"), S2 As String = "Station 2'2,1,Enb.,120,120,120,120,FH,0"
+        IO.File.WriteAllLines(Dosya, {"D¶1¶1¶1¶1¶1¶1¶1¶", "A¶Mod.TcpIp'127.0.0.1,15999,100,200", "B¶" & RtuPollTests.Station1, "C¶G1'Cycle 1",
+            "A¶Mod.TcpIp'127.0.0.1,15998,100,200", "B¶" & S2, "C¶G2'Cycle 1",
+            "Tag¶" & RtuPollTests.Station1 & "¶G1¶Cycle 1¶40001¶A¶Usigned int16", "Tag¶" & S2 & "¶G2¶Cycle 1¶40002¶B¶Usigned int16¶7¶"})
+        C.LoadSettings_ = Dosya
+        Dim Ag2 = C.TreeView1.Nodes(1)
+        Assert.Equal(S2 & "G2'Cycle 1", Ag2.Nodes(0).Text & Ag2.Nodes(0).Nodes(0).Text)
+        Assert.Equal(RtuPollTests.Station1 & "|G1|Cycle 1|40001|A|Usigned int16|||" & vbLf & S2 & "|G2|Cycle 1|40002|B|Usigned int16|7||" & vbLf, StandIn.Tablo(C))
+        D.Cevapla(Of Form)(Nothing)
+        Tikla(Ag2, C.AddToolStripMenuItem)
+        Assert.Equal({1, 2}, {C.TreeView1.Nodes(0).Nodes.Count, Ag2.Nodes.Count})
     End Sub
 
     <Fact>

@@ -145,6 +145,15 @@ Public Class RtuPollTests
         End Using
     End Sub
 
+    ' A poll time above 10 s: a write still goes out at once.
+    <Fact>
+    Public Sub LongPollTimeStillSends()
+        Using c = Connected("Mod.Rtu'" & StandIn.Port & ",9600,None,1,None,20000,300", {"Station 1|G1|Cycle 1|40801|H|Usigned int16"}, New Dictionary(Of UInteger, String))
+            c.Value_(0) = "8"
+            Assert.True(StandIn.Until(Function() StandIn.Holding(800) = 8, 3))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AutoStartConnectsALoadedProject()
         Using c As New RtuServer.RtuServer_

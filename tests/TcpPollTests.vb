@@ -36,16 +36,26 @@ Public Class TcpPollTests
         End Using
     End Sub
 
+    ' The station's mark is cleared on the control's own thread, checked here as a debugger has it.
     <Fact>
     Public Sub MovesToTheBackupServerAfterFailures()
         Dim v As New Dictionary(Of UInteger, String)
-        Using c = Tcp(Dead, v, Sub(x)
-                                   x.ServerIpArray = {Dead}
-                                   x.ServerIp2Array = {Live}
-                               End Sub)
-            Assert.True(StandIn.Until(Function() v.Count = 2))
-            Assert.Equal("1123", v(0))
-        End Using
+        Control.CheckForIllegalCrossThreadCalls = True
+        Try
+            Using c = Tcp(Dead, v, Sub(x)
+                                       x.ServerIpArray = {Dead}
+                                       x.ServerIp2Array = {Live}
+                                   End Sub), f As New Form
+                f.Controls.Add(c)
+                f.Show()
+                Assert.True(StandIn.Until(Function() v.Count = 2))
+                Assert.Equal("1123", v(0))
+                ' Four failures move to the backup, whose first reply clears the mark and is good.
+                Assert.Equal("4", c.BadCount.Text)
+            End Using
+        Finally
+            Control.CheckForIllegalCrossThreadCalls = False
+        End Try
     End Sub
 
     <Fact>

@@ -193,7 +193,7 @@ Partial Public Class RtuServer_
         End If
         If StationProperties.CheckBox2.Checked = True Then name = name & ",1" Else name = name & ",0"
         '............
-        TreeView1.Nodes(0).Nodes.Add(name)
+        TreeView1.SelectedNode.Nodes.Add(name)
         TreeView1.SelectedNode.Expand()
     End Sub
     '-----------------------------------------------------------------------------

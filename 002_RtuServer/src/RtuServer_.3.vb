@@ -171,6 +171,8 @@ Atla5:
                 Else
                     DataGridView1.Item(4, Sayac).ErrorText = "Wrong Value!"
                 End If
+                ' A checked write value stays; only the skipped ones are cleared.
+                Continue For
 Atla6:
                 DataGridView1.Item(4, Sayac).Value = ""
             Next

@@ -61,10 +61,11 @@ Partial Public Class RtuServer_
         Dim TagAdress() As String
         Dim Fc_Dur As Boolean
         Dim AdressKeep As New Point
+        Dim SR As System.IO.StreamReader = Nothing
         Try
             Acılıs()
             If My.Computer.FileSystem.FileExists(FileName_) = True Then
-                Dim SR As System.IO.StreamReader = GetStreamReader()
+                SR = GetStreamReader()
                 Do While SR.Peek >= 0
                     FileLyn = SR.ReadLine
                     ' Each line is split on "¶"; field 0 selects the record: D for display
@@ -151,6 +152,7 @@ Partial Public Class RtuServer_
                     If Tarama(0) = "A" Then
                         TreeView1.Nodes.Add(Tarama(1))
                         Node_Index = Node_Index + 1
+                        ComDef = 0
                     End If
                     If Tarama(0) = "B" Then
                         Dim GrupKontrol() As String = Split(Tarama(1), ",", -1)
@@ -199,14 +201,15 @@ Partial Public Class RtuServer_
                             End If
                             DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(4).Value = Tarama(5)
                             DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(5).Value = Tarama(6)
-                            DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(6).Value = Tarama(7)
-                            DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(7).Value = Tarama(8)
+                            If Tarama.Length > 7 Then DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(6).Value = Tarama(7)
+                            If Tarama.Length > 8 Then DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(7).Value = Tarama(8)
                         End If
                     End If
                 Loop
                 SR.Close()
             End If
         Catch ex As Exception
+            If Not SR Is Nothing Then SR.Close()
             RaiseEvent GenericErr_(Me, "File Load Error:" + ex.Message())
         End Try
 
@@ -259,6 +262,7 @@ Partial Public Class RtuServer_
             ' A rejected write first sends the current read value through ReadValue_ so the host
             ' can revert, then raises SetErr_.
             Dim YazYer As Integer
+            If TagId > DataGridView2.RowCount - 1 Then RaiseEvent SetErr_(Me, CUInt(TagId)) : Exit Property
             If Connect_ = False Then
                 RaiseEvent ReadValue_(Me, CUInt(TagId), DataGridView2.Rows(TagId).Cells(6).Value)
             ElseIf value = "" Then

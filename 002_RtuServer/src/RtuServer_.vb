@@ -88,6 +88,8 @@ Partial Public Class RtuServer_
                         End If
                     End If
                 End If
+                ' A client left by a failed connect is closed before the next one is made.
+                If Not client Is Nothing Then client.Close()
                 client = New TcpClient
                 Dim result As IAsyncResult = client.BeginConnect(Serverip, CInt(ServerPort), Nothing, Nothing)
                 Dim success As Boolean = result.AsyncWaitHandle.WaitOne(TimeOutTime, True)
@@ -127,13 +129,13 @@ Partial Public Class RtuServer_
             Dim SayRead As Integer = 0
             Dim MSS As Integer = Val(TimeOutTime / 100)
             If MSS > 50 Then MSS = 50
-            ' Each Read fills the buffer from index 0, so SayRead is the count of the last read
-            ' only. The sleep is TimeOutTime/100, at most 50 ms: 3000 ms gives 30 ms.
+            ' Each Read adds to the buffer after the bytes already read, so a reply split across
+            ' segments is whole. The sleep is TimeOutTime/100, at most 50 ms: 3000 ms gives 30 ms.
             Do
-                SayRead = stream.Read(Byt2Arr, 0, Byt2Arr.Length)
+                SayRead += stream.Read(Byt2Arr, SayRead, Byt2Arr.Length - SayRead)
 
                 Threading.Thread.Sleep(MSS)
-            Loop Until Not stream.DataAvailable
+            Loop Until Not stream.DataAvailable OrElse SayRead = Byt2Arr.Length
 
             TimeOutSyc = False
 
@@ -170,12 +172,15 @@ Partial Public Class RtuServer_
 
                 GoodCountTcp += 1
                 HataSayac = 0
-                ' A good reply clears the Salmon failure mark on this device's node.
-                For k = 0 To TreeView1.Nodes(0).Nodes.Count - 1
-                    If TreeView1.Nodes(0).Nodes(k).Text = DataGridView2.Rows(RowNo_).Cells(0).Value Then
-                        If TreeView1.Nodes(0).Nodes(k).BackColor = Color.Salmon Then TreeView1.Nodes(0).Nodes(k).BackColor = Color.White
-                    End If
-                Next
+                ' A good reply clears the Salmon failure mark on this device's node, on the control's
+                ' own thread, since this runs on a pool thread.
+                Invoke(New MethodInvoker(Sub()
+                                             For k = 0 To TreeView1.Nodes(0).Nodes.Count - 1
+                                                 If TreeView1.Nodes(0).Nodes(k).Text = DataGridView2.Rows(RowNo_).Cells(0).Value Then
+                                                     If TreeView1.Nodes(0).Nodes(k).BackColor = Color.Salmon Then TreeView1.Nodes(0).Nodes(k).BackColor = Color.White
+                                                 End If
+                                             Next
+                                         End Sub))
                 Exit Sub
             Else
                 BadCountTcp = 1
@@ -374,8 +379,9 @@ HataVar:
 
     Private Sub Poke_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Poke.Tick
         On Error Resume Next
-        ' PollSyc_ grows by 10 each tick. The cap keeps it from overflowing while no poll is due.
-        If PollSyc_ > 10100 Then PollSyc_ = 10100
+        ' PollSyc_ grows by 10 each tick. The cap keeps it from overflowing while no poll is due, and
+        ' lets it still pass the poll time and the timeout.
+        If PollSyc_ > Math.Max(PollTime, TimeOutTime) Then PollSyc_ = Math.Max(PollTime, TimeOutTime)
         '************timeout kontrolü****************
         If Not TimeOutCnt = -1 Then
             ' This is counted in ticks. At 10 per tick, as PollSyc_ assumes, 60000 ticks matches

@@ -10,8 +10,8 @@ Partial Public Class RtuServer_
         If Not e.KeyData = Keys.Enter Then Exit Sub
         ' Non-integer text stops here, since the string comparison below could not convert it.
         If integer_kontrol("Usigned int16", CycleSec.Text) = False Then Exit Sub
-        ' Enter accepts cycles from 1 to 10000.
-        If CycleSec.Text < 1 Or CycleSec.Text > 10000 Then
+        ' Enter accepts cycles from 1 to 100, as leaving the field does.
+        If CycleSec.Text < 1 Or CycleSec.Text > 100 Then
             CycleSec.BackColor = Color.Salmon
         Else
             CycleSec.BackColor = Color.LightGreen

@@ -188,6 +188,7 @@ jump1:
     End Sub
 
     Private Sub Button27_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button27.Click
+        If ComboBox1.SelectedIndex = -1 Then Exit Sub
         If IsNumeric(TextBox8.Text) Then
             ' Accepts cycles from 1 to 100 for the selected group.
             If TextBox8.Text > 0 And TextBox8.Text <= 100 Then
