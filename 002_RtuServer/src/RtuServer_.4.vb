@@ -262,10 +262,10 @@ Partial Public Class RtuServer_
             ' A rejected write first sends the current read value through ReadValue_ so the host
             ' can revert, then raises SetErr_.
             Dim YazYer As Integer
-            If TagId > DataGridView2.RowCount - 1 Then RaiseEvent SetErr_(Me, CUInt(TagId)) : Exit Property
-            If Connect_ = False Then
+            ' A TagId past the last row has no read value to send back and falls through to SetErr_.
+            If Connect_ = False And TagId < DataGridView2.RowCount Then
                 RaiseEvent ReadValue_(Me, CUInt(TagId), DataGridView2.Rows(TagId).Cells(6).Value)
-            ElseIf value = "" Then
+            ElseIf value = "" And TagId < DataGridView2.RowCount Then
                 RaiseEvent ReadValue_(Me, CUInt(TagId), DataGridView2.Rows(TagId).Cells(6).Value)
             ElseIf TagId <= DataGridView2.RowCount - 1 Then
                 ' On True, Ret_Sayi holds the value to send, which is kept in column 7.
