@@ -13,7 +13,7 @@ trap 'kill $slave $socat' EXIT
 run="mono"; [ -n "$DISPLAY" ] || run="xvfb-run -a mono"
 export LANG=en_US.ISO-8859-1 LD_PRELOAD=$PWD/stubs/ptyshim/ptyshim.so MONO_IOMAP=all
 if [ "$1" = com ]; then
-  $run 003_RTUServerCOM/example/bin/Debug/net48/ComHostExample.exe "$PWD/samples/${2:-tcp}.rtu"
+  $run RTUServerCOM/example/bin/Debug/net48/ComHostExample.exe "$PWD/samples/${2:-tcp}.rtu"
 else
-  $run 004_Vb2005RtuServerExample/src/bin/Debug/net48/Vb2005RtuServerExample.exe
+  $run Vb2005RtuServerExample/src/bin/Debug/net48/Vb2005RtuServerExample.exe
 fi
