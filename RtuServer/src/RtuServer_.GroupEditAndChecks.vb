@@ -167,7 +167,6 @@ a:      str = Mid(str, sh, 1) & " Illegal Character"
     ''' fall in the years 1991 to 2167.
     ''' </summary>
     Public Function integer_kontrol(ByVal tip As String, ByVal textt As String)
-        Dim exp As Integer
         Dim max As String
         Dim min As String
         If tip = "Date" Then
@@ -192,8 +191,8 @@ a:      str = Mid(str, sh, 1) & " Illegal Character"
             End Try
         End If
         ' Any type name not listed below keeps the range 0 to 1.
-        min = CStr(0)
-        max = CStr(1)
+        min = "0"
+        max = "1"
 
         If textt = "" Then Return False
         If Mid(textt, textt.Length, 1) = " " Then Return False
@@ -234,33 +233,33 @@ a:      str = Mid(str, sh, 1) & " Illegal Character"
         Else
 
             If tip = "Bcd" Then
-                min = CStr(0)
-                max = CStr(9999)
+                min = "0"
+                max = "9999"
             End If
 
             If tip = "Long Bcd" Then
-                min = CStr(0)
-                max = CStr(99999999)
+                min = "0"
+                max = "99999999"
             End If
 
             If tip = "Usigned int16" Then
-                min = CStr(0)
-                max = CStr(65535)
+                min = "0"
+                max = "65535"
             End If
 
             If tip = "Signed int16" Then
-                min = CStr(-32768)
-                max = CStr(32767)
+                min = "-32768"
+                max = "32767"
             End If
 
             If tip = "Usigned int32" Then
-                min = CStr(0)
-                max = CStr(4294967295)
+                min = "0"
+                max = "4294967295"
             End If
 
             If tip = "Signed int32" Then
-                min = CStr(-2147483648)
-                max = CStr(2147483647)
+                min = "-2147483648"
+                max = "2147483647"
             End If
 
             ' Exponents and decimal separators are refused, so only whole numbers reach the range
@@ -288,10 +287,9 @@ a:      str = Mid(str, sh, 1) & " Illegal Character"
         If Mid(textt, textt.Length, 1) = "-" Then Return False
         If Mid(textt, textt.Length, 1) = "+" Then Return False
         If IsNumeric(textt) Then
-10:         Try
-                exp = 0
-                Dim konumsaat As Single = textt
-                Ret_Sayi = CStr(konumsaat)
+            Try
+                Dim Deger As Single = textt
+                Ret_Sayi = CStr(Deger)
                 Return True
             Catch ex As Exception : Return False
             End Try

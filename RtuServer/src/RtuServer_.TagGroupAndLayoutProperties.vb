@@ -12,17 +12,17 @@ Partial Public Class RtuServer_
     '------------------------------------------------
     Public Property AnInpBlockSize_(ByVal StationName As String) As UInt16
         Get
-            Dim c() As String
-            Dim c1() As String
+            Dim Readstrings() As String
+            Dim RStrings() As String
             If TreeView1.Nodes.Count > 0 Then
                 For i = 0 To TreeView1.Nodes(0).Nodes.Count - 1
                     ' Station node text is the name, an apostrophe, then nine comma-separated
                     ' fields. Field 6 is the analog input block size. Val gives 0 when the field
                     ' is not numeric.
-                    c = Split(TreeView1.Nodes(0).Nodes(i).Text, "'")
-                    If c(0) = StationName Then
-                        c1 = Split(c(1), ",")
-                        Return Val(c1(6))
+                    Readstrings = Split(TreeView1.Nodes(0).Nodes(i).Text, "'")
+                    If Readstrings(0) = StationName Then
+                        RStrings = Split(Readstrings(1), ",")
+                        Return Val(RStrings(6))
                     End If
                 Next
             End If
@@ -34,26 +34,26 @@ Partial Public Class RtuServer_
             ' Values outside 1..125 are rejected, not clamped.
             If value < 1 Or value > 125 Then Exit Property
             If TreeView1.Nodes.Count > 0 Then
-                Dim c() As String
-                Dim c1() As String
-                Dim c2 As String
+                Dim Readstrings() As String
+                Dim RStrings() As String
+                Dim FinalString As String
                 For i = 0 To TreeView1.Nodes(0).Nodes.Count - 1
-                    c = Split(TreeView1.Nodes(0).Nodes(i).Text, "'")
-                    If c(0) = StationName Then
-                        c1 = Split(c(1), ",")
-                        c1(6) = value
+                    Readstrings = Split(TreeView1.Nodes(0).Nodes(i).Text, "'")
+                    If Readstrings(0) = StationName Then
+                        RStrings = Split(Readstrings(1), ",")
+                        RStrings(6) = value
                         ' The text is rebuilt from fields 0 to 8 only, so any field after the
                         ' ninth is dropped. For example, "St1'a,b,c,d,e,f,10,g,h" with value 20
                         ' becomes "St1'a,b,c,d,e,f,20,g,h".
-                        c2 = c(0) & "'" & c1(0) & "," & c1(1) & "," & c1(2) & "," & c1(3) & "," & c1(4) & "," & c1(5) & "," & c1(6) & "," & c1(7) & "," & c1(8)
+                        FinalString = Readstrings(0) & "'" & RStrings(0) & "," & RStrings(1) & "," & RStrings(2) & "," & RStrings(3) & "," & RStrings(4) & "," & RStrings(5) & "," & RStrings(6) & "," & RStrings(7) & "," & RStrings(8)
                         For j = 0 To DataGridView2.RowCount - 1
                             ' The grid is matched against the node's old text, so the grid must be
                             ' updated before the tree node is renamed below.
                             If TreeView1.Nodes(0).Nodes(i).Text = DataGridView2.Rows(j).Cells(0).Value Then
-                                DataGridView2.Rows(j).Cells(0).Value = c2
+                                DataGridView2.Rows(j).Cells(0).Value = FinalString
                             End If
                         Next
-                        TreeView1.Nodes(0).Nodes(i).Text = c2
+                        TreeView1.Nodes(0).Nodes(i).Text = FinalString
                         Exit For
                     End If
                 Next
@@ -72,8 +72,6 @@ Partial Public Class RtuServer_
             Call GroupGotur(TreeView1.SelectedNode.Text)
 
         End If
-        Dim y As Integer = DataGridView2.RowCount - 1
-        If y < 0 Then y = 0
         ' The first index selects grid column 0 to 6, and the second selects the row.
         Dim TagList(6, DataGridView2.RowCount - 1) As String
         For i As Integer = 0 To DataGridView2.RowCount - 1
@@ -119,7 +117,6 @@ Partial Public Class RtuServer_
     '------------------------------------------------
     Public Property GroupCycle_(ByVal GroupName As String) As UInt16
         Get
-            Dim c As Integer
             For i = 0 To DataGridView2.RowCount - 1
                 If GroupName = DataGridView2.Rows(i).Cells(1).Value Then
                     ' The cell reads "Cycle N". Mid from position 7 skips the six characters of
@@ -143,11 +140,11 @@ Partial Public Class RtuServer_
                 End If
             Next
             If TreeView1.Nodes.Count > 0 Then
-                Dim c() As String
+                Dim splitted() As String
                 For i = 0 To TreeView1.Nodes(0).Nodes.Count - 1
                     For j = 0 To TreeView1.Nodes(0).Nodes(i).Nodes.Count - 1
-                        c = Split(TreeView1.Nodes(0).Nodes(i).Nodes(j).Text, "'")
-                        If GroupName = c(0) Then
+                        splitted = Split(TreeView1.Nodes(0).Nodes(i).Nodes(j).Text, "'")
+                        If GroupName = splitted(0) Then
                             ' The group node text is rebuilt as the name, an apostrophe, then
                             ' "Cycle N".
                             TreeView1.Nodes(0).Nodes(i).Nodes(j).Text = GroupName & "'Cycle " & value
@@ -195,9 +192,9 @@ Partial Public Class RtuServer_
         Dim Value(-1) As String
         Dim GroupVal As String = ""
         For i = 0 To DataGridView2.RowCount - 1
-            Dim StAddr() As String = Split(DataGridView2.Rows(i).Cells(2).Value, " ")
+            Dim CycleText() As String = Split(DataGridView2.Rows(i).Cells(2).Value, " ")
             Dim st() As String = Split(DataGridView2.Rows(i).Cells(0).Value, "'")
-            Dim x As String = st(0) & "," & DataGridView2.Rows(i).Cells(1).Value & "," & StAddr(1)
+            Dim x As String = st(0) & "," & DataGridView2.Rows(i).Cells(1).Value & "," & CycleText(1)
             ' A new entry starts only when station, group or cycle differs from the previous row.
             ' Duplicates that are not adjacent are kept, and an empty grid returns a zero-length
             ' array. An entry looks like "St1,G1,250".
@@ -218,10 +215,10 @@ Partial Public Class RtuServer_
             ' The key is the whole column 0 text plus the group name. The cycle is not part of the
             ' key, so a cycle change inside a run of rows adds no entry.
             If GroupVal <> x Then
-                Dim StAddr() As String = Split(DataGridView2.Rows(i).Cells(2).Value, " ")
+                Dim CycleText() As String = Split(DataGridView2.Rows(i).Cells(2).Value, " ")
                 ReDim Preserve Value(Value.Length)
                 ' Index 1 is the number after "Cycle ", and it is converted to UInt16.
-                Value(Value.Length - 1) = StAddr(1)
+                Value(Value.Length - 1) = CycleText(1)
                 GroupVal = x
             End If
         Next

@@ -7,14 +7,12 @@ Partial Public Class RtuServer_
     '-----------------------------------------------------------------------------
     Private Sub AddNet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddNet.Click
         Dim name As String
-        Dim fa As String
         Acılıs()
         Me.Validate()
         '...........
         NetProperties.ComboBox1.Items.Clear()
         For Each port As String In IO.Ports.SerialPort.GetPortNames()
-            fa = port
-            NetProperties.ComboBox1.Items.Add(fa.ToString)
+            NetProperties.ComboBox1.Items.Add(port)
         Next
         If NetProperties.ComboBox1.Items.Count > 0 Then
             NetProperties.ComboBox1.SelectedIndex = 0
@@ -70,7 +68,6 @@ Partial Public Class RtuServer_
     '-----------------------------------------------------------------------------
     Private Sub PropertiesNet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PropertiesNet.Click
         Dim mystr(), mystr1(), name As String
-        Dim fa As String
         Me.Validate()
         '.......
         On Error Resume Next
@@ -81,8 +78,7 @@ Partial Public Class RtuServer_
         '----------------
         NetProperties.ComboBox1.Items.Clear()
         For Each port As String In IO.Ports.SerialPort.GetPortNames()
-            fa = port
-            NetProperties.ComboBox1.Items.Add(fa.ToString)
+            NetProperties.ComboBox1.Items.Add(port)
         Next
 
         If mystr(0) = "Mod.TcpIp" Then
@@ -176,7 +172,7 @@ Partial Public Class RtuServer_
             GoTo 10
         End If
         '....................
-        name = "" : name = StationProperties.TextBox1.Text & "'" & StationProperties.NumericUpDown5.Value & "," & StationProperties.NumericUpDown6.Value & ","
+        name = StationProperties.TextBox1.Text & "'" & StationProperties.NumericUpDown5.Value & "," & StationProperties.NumericUpDown6.Value & ","
         ' Station text is name'address,NumericUpDown6,Enb.|Dis.,NumericUpDown1..4,FH|FL,1|0. The
         ' edit handler and the checks split it on "'" and then on ",".
         If StationProperties.CheckBox1.Checked = True Then
@@ -292,7 +288,7 @@ Partial Public Class RtuServer_
             GoTo 10
         End If
         '....................
-        name = "" : name = StationProperties.TextBox1.Text & "'" & StationProperties.NumericUpDown5.Value & "," & StationProperties.NumericUpDown6.Value & ","
+        name = StationProperties.TextBox1.Text & "'" & StationProperties.NumericUpDown5.Value & "," & StationProperties.NumericUpDown6.Value & ","
         If StationProperties.CheckBox1.Checked = True Then
             name = name & "Enb.,"
         Else

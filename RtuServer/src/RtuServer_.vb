@@ -104,9 +104,8 @@ Partial Public Class RtuServer_
                 HataSayac = 0
             End If
 
-            Dim confstring As UInt16 = SendTcpString.Length
-            Dim biconfsring(1) As Byte
-            biconfsring = BitConverter.GetBytes(confstring)
+            Dim RequestLength As UInt16 = SendTcpString.Length
+            Dim RequestLengthBytes() As Byte = BitConverter.GetBytes(RequestLength)
             If TransactionIdentifier < 255 Then
                 TransactionIdentifier += 1
             Else
@@ -118,7 +117,7 @@ Partial Public Class RtuServer_
             ' The header is six bytes: the rolling counter, three zero bytes, then the request
             ' length high byte first, because BitConverter gives the low byte first on Windows.
             ' Example: a 6-character request with counter 7 gets 07 00 00 00 00 06.
-            SendTcpString = Chr(TransactionIdentifier) & Chr(0) & Chr(0) & Chr(0) & Chr(biconfsring(1)) & Chr(biconfsring(0)) & SendTcpString
+            SendTcpString = Chr(TransactionIdentifier) & Chr(0) & Chr(0) & Chr(0) & Chr(RequestLengthBytes(1)) & Chr(RequestLengthBytes(0)) & SendTcpString
             Dim Str() As Byte = System.Text.Encoding.Default.GetBytes(SendTcpString)
 
 
@@ -127,7 +126,7 @@ Partial Public Class RtuServer_
 
             Dim Byt2Arr(client.ReceiveBufferSize - 1) As Byte
             Dim SayRead As Integer = 0
-            Dim MSS As Integer = Val(TimeOutTime / 100)
+            Dim MSS As Integer = TimeOutTime / 100
             If MSS > 50 Then MSS = 50
             ' Each Read adds to the buffer after the bytes already read, so a reply split across
             ' segments is whole. The sleep is TimeOutTime/100, at most 50 ms: 3000 ms gives 30 ms.
@@ -235,7 +234,7 @@ HataVar:
         '**********Gonderme ilk sıra kontrol ediliyor-------------------**********************
         If Not TcpNext Then Exit Sub
         If HbError Then
-            Dim SplitBuf() As String = Split(DataGridView2.Rows(RowNo_).Cells(0).Value, ("'"))
+            Dim SplitBuf() As String = Split(DataGridView2.Rows(RowNo_).Cells(0).Value, "'")
             ' QueryWait below 2 means the failed exchange was a read. A failed write is reported
             ' through SendHata instead.
             If QueryWait < 2 Then

@@ -374,7 +374,7 @@ jump1:
     End Sub
 
     Private Sub RtuServer_1_GenericErr_(ByVal sender As Object, ByVal Message As String) Handles RtuServer_1.GenericErr_
-        MsgBox(Message.ToString)
+        MsgBox(Message)
     End Sub
 
     Private Sub RtuServer_1_ReadErr_(ByVal sender As Object, ByVal TagId As UInteger) Handles RtuServer_1.ReadErr_
