@@ -316,14 +316,14 @@ a:      str = Mid(str, sh, 1) & " Illegal Character"
                 ' seconds before it is split.
                 MiliSecond = TotalMiliSec / 10000
                 MiliSecond *= 10000
-                Hour = TotalMiliSec / &H36EE80
+                Hour = TotalMiliSec / 3600000
                 ' / yields a Double and storing it in an Integer rounds to nearest, so step back
                 ' when it rounded up. 5,400,000 ms gives 1.5, rounded to 2, and 2 × 3,600,000
                 ' exceeds it, so Hour becomes 1.
-                If Hour * &H36EE80 > TotalMiliSec Then Hour -= 1
-                Minute = ((MiliSecond - Hour * &H36EE80) / &HEA60)
-                If Minute * &HEA60 + Hour * &H36EE80 > TotalMiliSec Then Minute -= 1
-                Second = ((MiliSecond - Minute * &HEA60 - Hour * &H36EE80) / 1000)
+                If Hour * 3600000 > TotalMiliSec Then Hour -= 1
+                Minute = ((MiliSecond - Hour * 3600000) / 60000)
+                If Minute * 60000 + Hour * 3600000 > TotalMiliSec Then Minute -= 1
+                Second = ((MiliSecond - Minute * 60000 - Hour * 3600000) / 1000)
                 ' Rounding can give 60 seconds or 60 minutes, which are carried into the next
                 ' field.
                 If Second > 59 Then
@@ -340,9 +340,9 @@ a:      str = Mid(str, sh, 1) & " Illegal Character"
                 MiliSecond = TotalMiliSec / 1000
                 MiliSecond *= 1000
                 Ret_Sayi = "0" & AyracTime
-                Minute = TotalMiliSec / &HEA60
-                If Minute * &HEA60 > TotalMiliSec Then Minute -= 1
-                Second = ((MiliSecond - Minute * &HEA60) / 1000)
+                Minute = TotalMiliSec / 60000
+                If Minute * 60000 > TotalMiliSec Then Minute -= 1
+                Second = ((MiliSecond - Minute * 60000) / 1000)
                 If Second > 59 Then
                     Second = 0
                     Minute += 1
@@ -354,11 +354,11 @@ a:      str = Mid(str, sh, 1) & " Illegal Character"
                 MiliSecond = TotalMiliSec / 100
                 MiliSecond *= 100
                 Ret_Sayi = "0" & AyracTime
-                Minute = TotalMiliSec / &HEA60
-                If Minute * &HEA60 > TotalMiliSec Then Minute -= 1
-                Second = ((MiliSecond - Minute * &HEA60) / 1000)
-                If Second * 1000 + Minute * &HEA60 > TotalMiliSec Then Second -= 1
-                MiliSecond = MiliSecond - Minute * &HEA60 - Second * 1000
+                Minute = TotalMiliSec / 60000
+                If Minute * 60000 > TotalMiliSec Then Minute -= 1
+                Second = ((MiliSecond - Minute * 60000) / 1000)
+                If Second * 1000 + Minute * 60000 > TotalMiliSec Then Second -= 1
+                MiliSecond = MiliSecond - Minute * 60000 - Second * 1000
                 If MiliSecond > 900 Then
                     MiliSecond = 0
                     Second += 1
@@ -395,15 +395,15 @@ a:      str = Mid(str, sh, 1) & " Illegal Character"
         Dim Second As Byte
         Dim MiliSecond As Int16
         If TotalMiliSec > 86399999 Then Return "0" & AyracTime & "0" & AyracTime & "0.0"
-        Hour = CByte(TotalMiliSec / &H36EE80)
+        Hour = CByte(TotalMiliSec / 3600000)
         ' CByte rounds as well. 45,296,789 ms gives 12.58, rounded to 13 and corrected to 12, and
         ' ends as 12 h 34 min 56 s 789 ms.
-        If Hour * &H36EE80 > TotalMiliSec Then Hour -= 1
-        Minute = CByte((TotalMiliSec - Hour * &H36EE80) / &HEA60)
-        If Minute * &HEA60 + Hour * &H36EE80 > TotalMiliSec Then Minute -= 1
-        Second = CByte((TotalMiliSec - Minute * &HEA60 - Hour * &H36EE80) / 1000)
-        If Second * 1000 + Minute * &HEA60 + Hour * &H36EE80 > TotalMiliSec Then Second -= 1
-        MiliSecond = TotalMiliSec - Second * 1000 - Minute * &HEA60 - Hour * &H36EE80
+        If Hour * 3600000 > TotalMiliSec Then Hour -= 1
+        Minute = CByte((TotalMiliSec - Hour * 3600000) / 60000)
+        If Minute * 60000 + Hour * 3600000 > TotalMiliSec Then Minute -= 1
+        Second = CByte((TotalMiliSec - Minute * 60000 - Hour * 3600000) / 1000)
+        If Second * 1000 + Minute * 60000 + Hour * 3600000 > TotalMiliSec Then Second -= 1
+        MiliSecond = TotalMiliSec - Second * 1000 - Minute * 60000 - Hour * 3600000
         Return Hour & AyracTime & Minute & AyracTime & Second & "." & MiliSecond
     End Function
 

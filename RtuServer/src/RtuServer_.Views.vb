@@ -151,7 +151,7 @@ Partial Public Class RtuServer_
         Dim Ms As Long = Math.Abs(CLng(TotalMiliSec))
         Dim Isaret As String = ""
         If TotalMiliSec < 0 Then Isaret = "-"
-        Return Isaret & Ms \ &H36EE80 & AyracTime & (Ms \ &HEA60) Mod 60 & AyracTime & (Ms \ 1000) Mod 60 & "." & Ms Mod 1000
+        Return Isaret & Ms \ 3600000 & AyracTime & (Ms \ 60000) Mod 60 & AyracTime & (Ms \ 1000) Mod 60 & "." & Ms Mod 1000
     End Function
 
     ' The view is about to change (Connect too): a cell still being edited is committed, and the
